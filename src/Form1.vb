@@ -615,7 +615,7 @@ Public Class Form1
         gVoice.WaitUntilDone(1000)
     End Sub
 
-    Private Sub gVoice_EndStream(ByVal StreamNumber As Integer, ByVal StreamPosition As Object)
+    Private Sub gVoice_EndStream(ByVal StreamNumber As Integer, ByVal StreamPosition As Object) Handles gVoice.EndStream
         gSpeakDone = True
     End Sub
 
