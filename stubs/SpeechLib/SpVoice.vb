@@ -13,9 +13,9 @@ Public Class SpVoice
     Private Shared ReadOnly gAudioOutputs As New List(Of ISpeechObjectToken) From {New SpObjectToken("Name=Stand-in audio output")}
 
     Public Property Voice As ISpeechObjectToken
-    Public Property Rate As Integer = 0
+    Public Property Rate As Integer
     Public Property Volume As Integer = 100
-    Public Property Priority As SpeechVoicePriority = SpeechVoicePriority.SVPNormal
+    Public Property Priority As SpeechVoicePriority
     Public Property EventInterests As SpeechVoiceEvents
     Public Property AllowAudioOutputFormatChangesOnNextSet As Boolean = True
     Public Property AudioOutput As ISpeechObjectToken = gAudioOutputs(0)
@@ -31,7 +31,7 @@ Public Class SpVoice
     ''' <summary>Texts not yet done, the one being spoken first. Also the lock for all of them.</summary>
     Private ReadOnly gQueue As New Queue(Of Utterance)
     Private ReadOnly gContext As SynchronizationContext = If(SynchronizationContext.Current, New SynchronizationContext())
-    Private gStreamNumber As Integer = 0
+    Private gStreamNumber As Integer
     Private gWorker As Thread
 
     ''' <summary>Installs a voice described by SAPI-style attributes, such as "Name=たかし;Language=411".</summary>
