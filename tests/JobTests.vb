@@ -44,15 +44,13 @@ Public Class JobTests
 
     <Test> Public Sub PlayReadsChunkByChunkWithHighlight()
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
-        f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
-        f.RichTextBox1.Select(0, 0)
-        f.ToolStripButton_Play.PerformClick()
+        Play(f, "今日は晴れ。明日は雨。")
         Assert.That(f.ToolStripButton_Play.Text, [Is].EqualTo("Pause"))
         WaitUntil(Function() Spoken().Length = 1, "the first chunk")
         Assert.That({f.RichTextBox1.SelectionStart, f.RichTextBox1.SelectionLength}, [Is].EqualTo({0, 6}))
         WaitUntil(Function() Spoken().Length = 2, "the second chunk")
         Assert.That({f.RichTextBox1.SelectionStart, f.RichTextBox1.SelectionLength}, [Is].EqualTo({6, 5}))
-        WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
+        WaitForTheEnd(f)
 
         Assert.That(SpokenTexts(), [Is].EqualTo({"今日は晴れ。", "明日は雨。"}))
         Assert.That(f.RichTextBox1.SelectionLength, [Is].EqualTo(0))
@@ -65,7 +63,7 @@ Public Class JobTests
         f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
         f.RichTextBox1.Select(6, 5)
         f.ToolStripButton_Play.PerformClick()
-        WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
+        WaitForTheEnd(f)
 
         Assert.That(SpokenTexts(), [Is].EqualTo({"明日は雨。"}))
         Assert.That({f.RichTextBox1.SelectionStart, f.RichTextBox1.SelectionLength}, [Is].EqualTo({6, 5}))
@@ -73,9 +71,7 @@ Public Class JobTests
 
     <Test> Public Sub PauseCutsAndResumeRepeatsTheChunk()
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
-        f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
-        f.RichTextBox1.Select(0, 0)
-        f.ToolStripButton_Play.PerformClick()
+        Play(f, "今日は晴れ。明日は雨。")
         WaitUntil(Function() Spoken().Length = 1, "the first chunk")
         f.ToolStripButton_Play.PerformClick()
         Assert.That(f.ToolStripButton_Play.Text, [Is].EqualTo("Play"))
@@ -84,15 +80,13 @@ Public Class JobTests
         Assert.That(f.ToolStripButton_Stop.Enabled)
 
         f.ToolStripButton_Play.PerformClick()
-        WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
+        WaitForTheEnd(f)
         Assert.That(SpokenTexts(), [Is].EqualTo({"今日は晴れ。", "今日は晴れ。", "明日は雨。"}))
     End Sub
 
     <Test> Public Sub StopEndsTheReading()
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
-        f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
-        f.RichTextBox1.Select(0, 0)
-        f.ToolStripButton_Play.PerformClick()
+        Play(f, "今日は晴れ。明日は雨。")
         WaitUntil(Function() Spoken().Length = 1, "the first chunk")
         f.ToolStripButton_Stop.PerformClick()
         RunFor(1000)
@@ -112,12 +106,10 @@ Public Class JobTests
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
         Assert.That(f.ToolStripComboBox1.Items, [Is].EqualTo({"たかし", "けいこ", "ミク"}))
 
-        f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
-        f.RichTextBox1.Select(0, 0)
-        f.ToolStripButton_Play.PerformClick()
+        Play(f, "今日は晴れ。明日は雨。")
         WaitUntil(Function() Spoken().Length = 1, "the first chunk")
         f.ToolStripComboBox1.SelectedItem = "けいこ"
-        WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
+        WaitForTheEnd(f)
 
         Assert.That(Spoken()(0), [Does].StartWith("SpeechLib stand-in: voice=たかし "))
         Assert.That(Spoken()(1), [Does].StartWith("SpeechLib stand-in: voice=けいこ "))
@@ -162,7 +154,7 @@ Public Class JobTests
         Dim shown As String = Nothing
         OnDialog(Sub(d)
                      Dim about As DT_ClipBoardReader.AboutBox1 = CType(d, DT_ClipBoardReader.AboutBox1)
-                     shown = about.LabelProductName.Text & "|" & about.LabelVersion.Text & "|" & about.TextBoxDescription.Text & "|" & about.CheckBox_Kuten.Enabled
+                     shown = about.LabelProductName.Text & "|" & about.LabelVersion.Text & "|" & about.LabelCopyright.Text & "|" & about.TextBoxDescription.Text & "|" & about.CheckBox_Kuten.Enabled
                      about.CheckBox_Kigou.Checked = True
                      about.CheckBox_Kuten.Checked = about.CheckBox_Kuten.Enabled
                      about.TrackBar_Tone.Value = 2
@@ -172,7 +164,7 @@ Public Class JobTests
                  End Sub)
         f.ToolStripButton_Version.PerformClick()
 
-        Assert.That(shown, [Is].EqualTo("DTClipBoardReader|バージョン 1.0.0.0|クリップボードにコピーされた文章を表示し、音声で読み上げます。|False"))
+        Assert.That(shown, [Is].EqualTo("DTClipBoardReader|バージョン 1.0.0.0|Copyright © 2026|クリップボードにコピーされた文章を表示し、音声で読み上げます。|False"))
         Assert.That({f.gVoiceTone, f.gVoiceVol}, [Is].EqualTo({2, 3}))
         Assert.That(f.gSpeakPunc And f.gKuten And f.gMinimized)
         Assert.That(StandInLines().Any(Function(l) l.EndsWith("commands=<KUTOUTEN_ON> text=")))
@@ -199,9 +191,7 @@ Public Class JobTests
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
         Assert.That(f.Text, [Is].EqualTo("DTClipBoardReader　（フリー版）"))
 
-        f.RichTextBox1.Text = "今日は晴れ。明日は雨。"
-        f.RichTextBox1.Select(0, 0)
-        f.ToolStripButton_Play.PerformClick()
+        Play(f, "今日は晴れ。明日は雨。")
         WaitUntil(Function() f.RichTextBox1.SelectionLength = 6, "the first chunk to be highlighted")
         Assert.That(Spoken(), [Is].Empty)
     End Sub

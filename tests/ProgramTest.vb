@@ -77,11 +77,19 @@ Public MustInherit Class ProgramTest
         Return Output.ToString().Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("SpeechLib stand-in:")).ToArray()
     End Function
 
-    ''' <summary>Reads text from the start with the play button and waits until the reading ends.</summary>
-    Protected Sub ReadToEnd(ByVal f As DT_ClipBoardReader.Form1, ByVal text As String)
+    ''' <summary>Starts reading text from its start with the play button.</summary>
+    Protected Sub Play(ByVal f As DT_ClipBoardReader.Form1, ByVal text As String)
         f.RichTextBox1.Text = text
         f.RichTextBox1.Select(0, 0)
         f.ToolStripButton_Play.PerformClick()
+    End Sub
+
+    Protected Sub ReadToEnd(ByVal f As DT_ClipBoardReader.Form1, ByVal text As String)
+        Play(f, text)
+        WaitForTheEnd(f)
+    End Sub
+
+    Protected Sub WaitForTheEnd(ByVal f As DT_ClipBoardReader.Form1)
         WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
     End Sub
 

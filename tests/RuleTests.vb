@@ -64,7 +64,7 @@ Public Class RuleTests
         For Each expected As Integer In {1, 1, 2}
             handler.Invoke(f, {Nothing, "雪。"})
             RunFor(300)
-            WaitUntil(Function() Not f.ToolStripButton_Stop.Enabled, "the end of the reading")
+            WaitForTheEnd(f)
             Assert.That(Spoken().Length, [Is].EqualTo(expected))
         Next
     End Sub
