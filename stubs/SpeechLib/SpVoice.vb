@@ -10,6 +10,8 @@ Public Class SpVoice
     Public Event EndStream(ByVal StreamNumber As Integer, ByVal StreamPosition As Object)
 
     Private Shared ReadOnly gVoices As New List(Of ISpeechObjectToken)
+    ''' <summary>An XML tag, a command to the engine.</summary>
+    Private Shared ReadOnly gTag As New Regex("<[^<>]*>")
     Private Shared ReadOnly gAudioOutputs As New List(Of ISpeechObjectToken) From {New SpObjectToken("Name=Stand-in audio output")}
 
     Public Property Voice As ISpeechObjectToken
@@ -59,8 +61,8 @@ Public Class SpVoice
         Dim commands As String = ""
         Dim spoken As String = Text
         If (Flags And SpeechVoiceSpeakFlags.SVSFIsXML) <> 0 Then
-            commands = String.Concat(Regex.Matches(Text, "<[^<>]*>").Cast(Of Match)().Select(Function(m) m.Value))
-            spoken = Regex.Replace(Text, "<[^<>]*>", "")
+            commands = String.Concat(gTag.Matches(Text).Cast(Of Match)().Select(Function(m) m.Value))
+            spoken = gTag.Replace(Text, "")
             If spoken.Contains("<") Then Throw New FormatException("Malformed XML: " & Text)
         End If
         If (Flags And SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak) <> 0 Then Purge()
