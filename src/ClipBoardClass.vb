@@ -12,18 +12,26 @@ Public Class ClipBoardClass
 
     ''' <summary>Text already on the clipboard is not raised; only a change is.</summary>
     Public Sub doStartClipBoard()
-        If Clipboard.ContainsText() Then gLastText = Clipboard.GetText()
+        gLastText = getText()
         gTimer.Interval = 300
         gTimer.Start()
     End Sub
 
     Private Sub gTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles gTimer.Tick
-        If Not Clipboard.ContainsText() Then Exit Sub
-        Dim str As String = Clipboard.GetText()
-        If str = gLastText Then Exit Sub
+        Dim str As String = getText()
+        If str Is Nothing OrElse str = gLastText Then Exit Sub
         gLastText = str
         RaiseEvent getClipBoardData(Me, str)
     End Sub
+
+    ''' <summary>The clipboard's text; Nothing where it holds none or can't be read (Mono throws on some images).</summary>
+    Private Function getText() As String
+        Try
+            If Clipboard.ContainsText() Then Return Clipboard.GetText()
+        Catch ex As Exception
+        End Try
+        Return Nothing
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         gTimer.Dispose()

@@ -27,13 +27,16 @@ Public Class JobTests
     End Sub
 
     <Test> Public Sub CopiedTextIsShownAndRead()
-        Copy("前", "UTF8_STRING")
+        Dim png As New IO.MemoryStream
+        Dim image As New Bitmap(4, 4)
+        image.Save(png, Imaging.ImageFormat.Png)
+        Copy(png.ToArray(), "image/png")
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
         Copy("今日は晴れ。明日は雨。", "UTF8_STRING")
         WaitUntil(Function() SpokenTexts().Length = 1, "the copied text to be read")
         Assert.That(f.RichTextBox1.Text, [Is].EqualTo("今日は晴れ。明日は雨。"))
 
-        Clipboard.SetImage(New Bitmap(4, 4))
+        Copy(png.ToArray(), "image/png")
         RunFor(700)
         Assert.That(f.RichTextBox1.Text, [Is].EqualTo("今日は晴れ。明日は雨。"))
 

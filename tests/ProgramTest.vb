@@ -99,8 +99,12 @@ Public MustInherit Class ProgramTest
 
     ''' <summary>Puts data on the X clipboard as another program would, through xclip.</summary>
     Protected Shared Sub Copy(ByVal data As String, ByVal target As String)
+        Copy(Text.Encoding.UTF8.GetBytes(data), target)
+    End Sub
+
+    Protected Shared Sub Copy(ByVal data As Byte(), ByVal target As String)
         Dim xclip As Process = Process.Start(New ProcessStartInfo("xclip", "-selection clipboard -t " & target) With {.UseShellExecute = False, .RedirectStandardInput = True})
-        xclip.StandardInput.Write(data)
+        xclip.StandardInput.BaseStream.Write(data, 0, data.Length)
         xclip.StandardInput.Close()
         xclip.WaitForExit()
     End Sub
