@@ -8,7 +8,7 @@ Public Class ClipBoardClass
     Public Event getClipBoardData(ByVal sender As Object, ByVal str As String)
 
     Private WithEvents gTimer As New Timer
-    Private gLastText As String = ""
+    Private gLastText As String
 
     ''' <summary>Text already on the clipboard is not raised; only a change is.</summary>
     Public Sub doStartClipBoard()
