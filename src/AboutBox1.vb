@@ -72,8 +72,8 @@ Partial Public NotInheritable Class AboutBox1
             ComboBox1.Enabled = False
         End If
 
-        ' Index 0 always exists because either the devices or the placeholder item were added.
-        ComboBox1.SelectedIndex = 0
+        ' Selects the output saved on the last OK; 0, the first item, until one is saved.
+        ComboBox1.SelectedIndex = Form1.gAudioOutput
 
     End Sub
 

@@ -153,6 +153,7 @@ Public Class JobTests
     End Sub
 
     <Test> Public Sub VersionDialogHandsItsSettingsToTheWindow()
+        SpeechLib.SpVoice.InstallAudioOutput("Name=Headphones")
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
         Dim shown As String = Nothing
         OnDialog(Sub(d)
@@ -163,6 +164,7 @@ Public Class JobTests
                      about.TrackBar_Tone.Value = 2
                      about.TrackBar_Vol.Value = 3
                      about.CheckBox_Minimize.Checked = True
+                     about.ComboBox1.SelectedIndex = 1
                      about.Button_OK.PerformClick()
                  End Sub)
         f.ToolStripButton_Version.PerformClick()
@@ -174,6 +176,14 @@ Public Class JobTests
         Assert.That(StandInLines().Last(), [Does].EndWith("commands=<SET_TONE -5/> text="))
         ReadToEnd(f, "雨。")
         Assert.That(Spoken().Last(), [Does].Contain(" volume=30 punctuation=True "))
+
+        ' Reopened, the dialog shows the saved output, and OK keeps it.
+        OnDialog(Sub(d)
+                     shown = CType(d, DT_ClipBoardReader.AboutBox1).ComboBox1.Text
+                     CType(d, DT_ClipBoardReader.AboutBox1).Button_OK.PerformClick()
+                 End Sub)
+        f.ToolStripButton_Version.PerformClick()
+        Assert.That({shown, f.gAudioOutput.ToString()}, [Is].EqualTo({"Headphones", "1"}))
     End Sub
 
     <Test> Public Sub XmlCommandsGoToTheEngineAndRejectedTextIsReadPlain()

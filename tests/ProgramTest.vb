@@ -26,6 +26,7 @@ Public MustInherit Class ProgramTest
             Settings(p.Name) = value
         Next
         SpeechLib.SpVoice.UninstallVoices()
+        SpeechLib.SpVoice.UninstallAudioOutputs()
         SpeechLib.SpVoice.InstallVoice("Name=たかし;Language=411")
         gStdout = Console.Out
         Output = New IO.StringWriter()

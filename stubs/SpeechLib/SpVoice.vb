@@ -45,6 +45,15 @@ Public Class SpVoice
         gVoices.Clear()
     End Sub
 
+    ''' <summary>Adds an audio output after the stand-in's own one, which always comes first.</summary>
+    Public Shared Sub InstallAudioOutput(ByVal attributes As String)
+        gAudioOutputs.Add(New SpObjectToken(attributes))
+    End Sub
+
+    Public Shared Sub UninstallAudioOutputs()
+        gAudioOutputs.RemoveRange(1, gAudioOutputs.Count - 1)
+    End Sub
+
     Public Function GetVoices(Optional ByVal RequiredAttributes As String = "", Optional ByVal OptionalAttributes As String = "") As SpObjectTokens
         Return New SpObjectTokens(gVoices.Where(Function(t) t.MatchesAttributes(RequiredAttributes)))
     End Function
