@@ -388,7 +388,6 @@ Public Class Form1
         Dim sPos As Integer
         Dim nPos As Integer
         Dim tChar As Char
-        Dim s1 As String
         pChar = 0
         strPos = gNowSpeakingOffset
         ' Skips CR, LF, half-width and full-width spaces one character at a time.
@@ -402,11 +401,9 @@ Public Class Form1
             getStringRange.Length = 0
             Exit Function
         End If
-        sLen = gSpeakString.Length
         ' sPos is never changed, so 、 and ､ always end a chunk.
         sPos = 1
         Do While (sLen > strPos)
-            s1 = gSpeakString.Substring(strPos)
             If (gSpeakString.Substring(strPos).StartsWith("。")) Then
                 Exit Do
             End If
@@ -463,7 +460,7 @@ Public Class Form1
                     If pChar > 0 Then
                         Exit Do
                     End If
-                    tChar = CType(gSpeakString.Chars(nPos), Char)
+                    tChar = gSpeakString.Chars(nPos)
                     If AscW(tChar) < &H80 Then
                         Exit Do
                     End If
@@ -576,7 +573,6 @@ Public Class Form1
     ''' RichTextBox1.
     ''' </summary>
     Public Sub doSpeakStringSet(ByVal str As String, ByVal offset As Integer, ByVal invert As Boolean)
-        gSpeakString = Nothing
         gSpeakString = str
         gNowSpeakingOffset = offset
         gInvertMode = invert
@@ -586,7 +582,6 @@ Public Class Form1
         Me.Timer1.Stop()
         Me.Timer1.Enabled = False
         ' An empty text leaves the timer stopped, so no SpeakDone reset happens.
-        If gSpeakString.Length = 0 Then Exit Sub
         If gSpeakString.Length = 0 Then Exit Sub
         gTtsSw = 0
         gSpeakNow = True
