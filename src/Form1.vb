@@ -338,9 +338,7 @@ Public Class Form1
 
     Private Sub ToolStripButton_Font_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton_Font.Click
         Dim curFont As Font = Me.RichTextBox1.Font
-        Dim curFColor As Color = Color.Black
-        curFont = Me.RichTextBox1.Font
-        curFColor = Me.RichTextBox1.ForeColor
+        Dim curFColor As Color = Me.RichTextBox1.ForeColor
 
         FontDialog1.AllowVerticalFonts = False
         FontDialog1.ShowColor = True
@@ -517,9 +515,8 @@ Public Class Form1
                                 isp += 1
                             Loop
                             If bStr.Length > isp Then
-                                Dim speakStr As String = bStr.Substring(isp)
                                 gSpeakDone = False
-                                Call Speak(speakStr)
+                                Call Speak(bStr.Substring(isp))
                             End If
                             ' Highlights the chunk now being read. Resume after a pause starts
                             ' from SelectionStart, so it repeats this interrupted chunk from its
@@ -736,10 +733,8 @@ Public Class Form1
     ''' Errors are swallowed so closing and stopping never fail here.
     ''' </summary>
     Private Sub SpeakReset()
-        Dim str As String
-        str = ""
         Try
-            gVoice.Speak(str, SpeechLib.SpeechVoiceSpeakFlags.SVSFDefault Or SpeechLib.SpeechVoiceSpeakFlags.SVSFlagsAsync Or SpeechLib.SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak)
+            gVoice.Speak("", SpeechLib.SpeechVoiceSpeakFlags.SVSFDefault Or SpeechLib.SpeechVoiceSpeakFlags.SVSFlagsAsync Or SpeechLib.SpeechVoiceSpeakFlags.SVSFPurgeBeforeSpeak)
         Catch ex As Exception
         End Try
     End Sub
@@ -935,9 +930,6 @@ Public Class Form1
             ' Call the base so the base events are connected.
             MyBase.OnSubscribeControlEvents(control)
 
-            ' Cast the control to a DomainUpDown control.
-            Dim domain As DomainUpDown = CType(control, DomainUpDown)
-
             ' Add the event.
             AddHandler DomainUpDown.SelectedItemChanged, _
                 AddressOf DomainUpDown_OnSelectedItemChanged
@@ -948,9 +940,6 @@ Public Class Form1
 
             ' Call the base method so the basic events are unsubscribed.
             MyBase.OnUnsubscribeControlEvents(control)
-
-            ' Cast the control to a DomainUpDown control.
-            Dim domain As DomainUpDown = CType(control, DomainUpDown)
 
             ' Remove the event.
             RemoveHandler DomainUpDown.SelectedItemChanged, _
