@@ -57,7 +57,7 @@ Public Class Form1
         Dim appName As String
         Dim c() As String
         Dim param As String
-        Dim sodo As Boolean = False
+        Dim startMinimized As Boolean = False
         Dim TsSize As Size
         Me.Text = "ドキュメントトーカ　クリップボードリーダー"
 
@@ -159,19 +159,19 @@ Public Class Form1
         Me.ToolStripButton_Play.Enabled = True
         Me.ToolStripButton_Stop.Enabled = False
         gPauseNow = False
-        sodo = False
+        startMinimized = False
 
         c = System.Environment.GetCommandLineArgs()
         For Each param In c
             ' Any argument starting with -s, in any case, starts the window minimized.
             If param.StartsWith("-s", StringComparison.CurrentCultureIgnoreCase) Then
                 ' パラメータが見つかった場合の処理
-                sodo = True
+                startMinimized = True
             End If
 
         Next
 
-        If (gMinimized = True) Or (sodo = True) Then
+        If (gMinimized = True) Or (startMinimized = True) Then
             Me.WindowState = FormWindowState.Minimized
         End If
 
@@ -753,7 +753,7 @@ Public Class Form1
     ''' Substring(0, sp) keeps the delimiter: "ab cd" becomes "ab ".
     ''' </summary>
     Public Sub TTS_UserDict(ByVal hWnd As Integer, ByVal tango As String)
-        Dim xType As String
+        Dim extraData As String
         Dim v1 As Object
         Dim r1 As Boolean
         Dim sp As Integer
@@ -781,9 +781,9 @@ Public Class Form1
             iRate = gVoice.Rate
             iVol = gVoice.Volume
             ' Example: Rate 4, Volume 70 and word "abc" give "$$$CSD$$$:4,70,0:abc".
-            xType = "$$$CSD$$$:" & iRate.ToString & "," & iVol.ToString & ",0:" & bStr
+            extraData = "$$$CSD$$$:" & iRate.ToString & "," & iVol.ToString & ",0:" & bStr
 
-            gVoice.DisplayUI(hWnd, "ユーザー辞書登録", "EngineProperties", xType)
+            gVoice.DisplayUI(hWnd, "ユーザー辞書登録", "EngineProperties", extraData)
         End If
 
     End Sub
