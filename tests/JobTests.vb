@@ -20,7 +20,7 @@ Public Class JobTests
         Settings.mMinimized = True
         Settings.mWindowSize = New Size(500, 300)
         Dim f As DT_ClipBoardReader.Form1 = StartProgram()
-        Assert.That(f.WindowState, [Is].EqualTo(FormWindowState.Minimized))
+        WaitUntil(Function() f.WindowState = FormWindowState.Minimized, "the window to be minimized")
 
         f.ToolStripButton_End.PerformClick()
         Assert.That(Settings.mWindowSize, [Is].EqualTo(New Size(500, 300)))
